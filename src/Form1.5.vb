@@ -141,7 +141,7 @@ Partial Public Class Form1
     Private Sub АдминистрированиеToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles АдминистрированиеToolStripMenuItem.Click
         frm_pass.ShowDialog()
     End Sub
-    Private Sub Btn_serial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Btn_serial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_serial.Click
         If Txt_serial.Text = "" Then
             Exit Sub
         End If
@@ -165,7 +165,7 @@ Partial Public Class Form1
             MsgBox("Нет доступа к серверу или неверный серийный номер", MsgBoxStyle.Critical, "Регистрация паркинга")
         End Try
     End Sub
-    Private Sub АналитикаToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub АналитикаToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles АналитикаToolStripMenuItem.Click
         Form2.Show()
     End Sub
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
@@ -224,7 +224,7 @@ Partial Public Class Form1
 
 
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Panno.Visible = True
         Pan_Admin.Visible = False
         АдминистрированиеToolStripMenuItem.Enabled = True
@@ -285,26 +285,26 @@ Partial Public Class Form1
         A_sands()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Clipboard.Clear()
         Clipboard.SetText(tls.Text)
     End Sub
-    Private Sub Btn_opros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Btn_opros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_opros.Click
         Zapros_Nastroek()
     End Sub
-    Private Sub Btn_synhr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Btn_synhr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_synhr.Click
         Sinronica()
     End Sub
-    Private Sub Btn_obnull_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Btn_obnull_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_obnull.Click
         Obnulenie()
     End Sub
-    Private Sub Cmb_obnul_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cmb_obnul_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmb_obnul.SelectedIndexChanged
         objIniFile.WriteString("FORM", "OBNUL", Cmb_obnul.SelectedIndex)
     End Sub
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Opros_postov()
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Zapros_Tablic()
     End Sub
 

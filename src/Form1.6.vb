@@ -94,7 +94,7 @@ Partial Public Class Form1
         Dim myCrypt$ = crypto.DecryptData(pass)
         Return myCrypt
     End Function
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         If txt_old_pass.Text <> Passwords Then
             MsgBox("Ошибка! Не правильный старый пароль", MsgBoxStyle.Critical, "Смена пароля")
         Else

@@ -1,0 +1,82 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' Starts the program as Windows does, through its entry point (by the launcher stand-in, which also
+''' raises DataReceived), from this output folder, and runs each step on the program's UI thread.
+''' </summary>
+Friend Module App
+
+    Private Ui As Thread
+    Private Main As Form1
+    Friend ReadOnly Folder As String = Application.StartupPath
+
+    ''' <summary>Clears the saved state that a test sets itself: config.ini and LOG.</summary>
+    Friend Sub Clean(Optional ByVal Config As String = "")
+        File.WriteAllText(Path.Combine(Folder, "config.ini"), Config)
+        If Directory.Exists(Path.Combine(Folder, "LOG")) Then Directory.Delete(Path.Combine(Folder, "LOG"), True)
+    End Sub
+
+    Friend Sub Start()
+        Main = Nothing
+        Ui = Launcher.Launcher.Start(GetType(Form1).Assembly)
+        Assert.True(WaitFor(Function() FindForm(GetType(Form1)) IsNot Nothing, 30, False), "the main window did not open")
+        Main = FindForm(GetType(Form1))
+        ' Mono's Form marks Shown, which follows Form1_Load, in this field.
+        Dim Shown = GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.True(WaitFor(Function() Shown.GetValue(Main), 30, False), "the main window is not shown")
+    End Sub
+
+    Friend Sub Close()
+        If Main IsNot Nothing AndAlso Ui.IsAlive Then Post(Sub() Main.Close())
+        Ui.Join(20000)
+    End Sub
+
+    Friend Function FindForm(ByVal Kind As Type) As Form
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Kind.IsInstanceOfType(Open) OrElse Open.GetType().Name = Kind.Name Then Return Open
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Runs a step on the UI thread and waits for it.</summary>
+    Friend Function Run(Of T)(ByVal Part As Func(Of Form1, T)) As T
+        Return Main.Invoke(Part, Main)
+    End Function
+
+    Friend Sub Run(ByVal Part As Action(Of Form1))
+        Main.Invoke(Part, Main)
+    End Sub
+
+    ''' <summary>Starts a step that opens a modal window, and does not wait for it.</summary>
+    Friend Sub Post(ByVal Part As Action(Of Form1))
+        Main.BeginInvoke(Part, Main)
+    End Sub
+
+    Friend Function WaitFor(ByVal Condition As Func(Of Form1, Boolean), Optional ByVal Seconds As Integer = 10, Optional ByVal OnUi As Boolean = True) As Boolean
+        Dim Until As Date = Date.Now.AddSeconds(Seconds)
+        Do
+            If If(OnUi, Run(Condition), Condition(Nothing)) Then Return True
+            Thread.Sleep(50)
+        Loop While Date.Now < Until
+        Return False
+    End Function
+
+    ''' <summary>Waits for the program's message box, closes it and hands back its text.</summary>
+    Friend Function Message() As String
+        Dim Box As Form = Nothing
+        Assert.True(WaitFor(Function() FindBox(Box), 10, False), "no message box")
+        Dim Text As String = Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)
+        Box.Invoke(New Action(AddressOf Box.Close))
+        WaitFor(Function() FindBox(Nothing) = False, 10, False)
+        Return Text
+    End Function
+
+    Private Function FindBox(ByRef Box As Form) As Boolean
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Open.GetType().Name = "MessageBoxForm" Then Box = Open : Return True
+        Next
+        Return False
+    End Function
+
+End Module
