@@ -51,15 +51,15 @@ Partial Public Class Form1
             ' Year and month folders come from the PC clock and only the day folder from the
             ' record, so a record from an earlier month is filed under the current one.
             If Dir("LOG\" & Gods, FileAttribute.Normal) = "" Then
-                Directory.CreateDirectory("LOG\" & Gods)
+                Directory.CreateDirectory(T_Kat & Gods)
             End If
 
             If Dir("LOG\" & Gods & "\" & Mes2, FileAttribute.Normal) = "" Then
-                Directory.CreateDirectory("LOG\" & Gods & "\" & Mes2)
+                Directory.CreateDirectory(T_Kat & Gods & "\" & Mes2)
             End If
 
             If Dir("LOG\" & Gods & "\" & Mes2 & "\" & Ddd(1), FileAttribute.Normal) = "" Then
-                Directory.CreateDirectory("LOG\" & Gods & "\" & Mes2 & "\" & Ddd(1))
+                Directory.CreateDirectory(T_Kat & Gods & "\" & Mes2 & "\" & Ddd(1))
             End If
 
             Publ_file = Application.StartupPath & "\LOG\" & Gods & "\" & Mes2 & "\" & Ddd(1)
@@ -148,7 +148,7 @@ Partial Public Class Form1
                 n_nums5 = Split(L_Box2(FF).Text, "=")(3)
 
                 Al_List(FF).Items.Add(n_nums & " " & n_nums3)
-                LB_HTML(FF).Items.Add(n_nums & " " & n_nums2 & " " & n_nums3 & " " & n_nums4 & " " & n_nums5)
+                LB_HTML(FF).Items.Add(n_nums & " " & n_nums3 & " " & n_nums4 & " " & n_nums5)
 
                 Min_p = Min_p + CDbl(Split(n_nums3, ":")(0))
                 Sec_p = Sec_p + CDbl(Split(n_nums3, ":")(1))
