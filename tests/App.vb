@@ -17,14 +17,38 @@ Friend Module App
         If Directory.Exists(Path.Combine(Folder, "LOG")) Then Directory.Delete(Path.Combine(Folder, "LOG"), True)
     End Sub
 
+    Private Snapshot As Dictionary(Of Reflection.FieldInfo, Object)
+
+    ''' <summary>
+    ''' Each start runs as in a new process: the module's numbers and texts are set back to what
+    ''' they were before the first start.
+    ''' </summary>
+    Private Sub ResetModule()
+        Dim Fields = GetType(Ustanovki).GetFields(Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).
+            Where(Function(Field) Field.FieldType.IsValueType OrElse Field.FieldType Is GetType(String))
+        If Snapshot Is Nothing Then Snapshot = Fields.ToDictionary(Function(Field) Field, Function(Field) Field.GetValue(Nothing))
+        For Each Saved In Snapshot
+            Saved.Key.SetValue(Nothing, Saved.Value)
+        Next
+        Received2.Text = ""
+    End Sub
+
     Friend Sub Start()
         Main = Nothing
+        ResetModule()
         Ui = Launcher.Launcher.Start(GetType(Form1).Assembly)
         Assert.True(WaitFor(Function() FindForm(GetType(Form1)) IsNot Nothing, 30, False), "the main window did not open")
         Main = FindForm(GetType(Form1))
         ' Mono's Form marks Shown, which follows Form1_Load, in this field.
         Dim Shown = GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Assert.True(WaitFor(Function() Shown.GetValue(Main), 30, False), "the main window is not shown")
+    End Sub
+
+    ''' <summary>Администрирование, then the password typed into frm_pass.</summary>
+    Friend Sub Login(ByVal Password As String)
+        Post(Sub(F) F.АдминистрированиеToolStripMenuItem.PerformClick())
+        Assert.True(WaitFor(Function(F) FindForm(GetType(frm_pass)) IsNot Nothing AndAlso FindForm(GetType(frm_pass)).Visible))
+        Run(Sub(F) Wash_Time_2021.My.MyProject.Forms.frm_pass.txt_pass.Text = Password)
     End Sub
 
     Friend Sub Close()
