@@ -57,8 +57,8 @@ Partial Public Class Form1
 
     Private Sub Form1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' The request and answer counters are kept in the registry across sessions.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\SolbeMex").SetValue("zap", zap)
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\SolbeMex").SetValue("otv", otv)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("zap", zap)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("otv", otv)
 
         objIniFile.WriteString("FORM", "Top", Me.Top)
         objIniFile.WriteString("FORM", "Left", Me.Left)

@@ -150,7 +150,7 @@ Partial Public Class Form1
             ' network or missing folder, shows the same message.
             My.Computer.Network.DownloadFile("http://www.parkhost.example/wash/" & Txt_serial.Text & "/test.txt", Application.StartupPath & "\test.txt")
             prov_b = 1
-            Lbl_name.Text = s_server & "/wash/" & Txt_serial.Text & "/wash.html"
+            Lbl_name.Text = s_server & "/wash/" & Txt_serial.Text & "/stat/wash.html"
             Lbl_name.Visible = True
             Txt_serial.Enabled = False
             Btn_serial.Visible = False
@@ -327,7 +327,7 @@ Partial Public Class Form1
         Dim aryFi As IO.FileInfo() = di.GetFiles()
         Dim fi As IO.FileInfo
         For Each fi In aryFi
-            H_Box1.Items.Add(fi)
+            H_Box1.Items.Add(fi.Name)
         Next
 
         ' The listboxes are scratch space: selecting an index makes .Text return that item.

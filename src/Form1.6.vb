@@ -108,11 +108,11 @@ Partial Public Class Form1
 
                 Dim regKey As Microsoft.Win32.RegistryKey
                 regKey = My.Computer.Registry.CurrentUser
-                regKey = regKey.CreateSubKey("Software\SolbeMex")
+                regKey = regKey.CreateSubKey("Software\ParkWash")
                 regKey.SetValue("Format", Passwords)
                 ' Reads the stored value back and decrypts it, so Passwords ends up holding the
                 ' plain new password, the form the old-password check compares against.
-                Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\SolbeMex", "Format", ""))
+                Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", ""))
                 MsgBox("Пароль изменён!", MsgBoxStyle.Information, "Смена пароля")
                 Button1.PerformClick()
             End If

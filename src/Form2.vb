@@ -24,7 +24,7 @@ Public Class Form2
         ' Get the root files Tree.
         Dim Dirs() As String = System.IO.Directory.GetDirectories(root)
         For Each Dir As String In Dirs
-            Dim New_Layout As TreeNode = Me.tvTree.Nodes.Add(Dir.Replace(root & "\", ""))
+            Dim New_Layout As TreeNode = Me.tvTree.Nodes.Add(IO.Path.GetFileName(Dir))
             Dim Directorys As DirectoryInfo = My.Computer.FileSystem.GetDirectoryInfo(Dir)
 
             Build_Tree(Directorys, New_Layout)

@@ -53,7 +53,11 @@ Friend Module App
 
     Friend Sub Close()
         If Main IsNot Nothing AndAlso Ui.IsAlive Then Post(Sub() Main.Close())
-        Ui.Join(20000)
+        Assert.True(Ui.Join(20000), "the program did not end: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(O) O.GetType().Name & "/" & O.Visible & "/" & O.Text)))
+        ' libgdiplus frees fonts through fontconfig, which is not safe beside a UI thread that makes
+        ' them: the finalizers run here, while no program runs.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     Friend Function FindForm(ByVal Kind As Type) As Form
@@ -85,6 +89,13 @@ Friend Module App
         Loop While Date.Now < Until
         Return False
     End Function
+
+    ''' <summary>Hands Display bytes as Receiver leaves them, "XX " each, as if they came from the line.</summary>
+    Friend Sub Receive(ByVal Main As Form1, ByVal Bytes As String)
+        RXCnt = Bytes.Length
+        Bytes.CopyTo(0, RXArray, 0, Bytes.Length)
+        GetType(Form1).GetMethod("Display", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, Nothing)
+    End Sub
 
     ''' <summary>Waits for the program's message box, closes it and hands back its text.</summary>
     Friend Function Message() As String

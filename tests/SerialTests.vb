@@ -199,24 +199,18 @@ Public Class SerialTests
     Public Sub PartialAnswersWaitForTheRest()
         App.Clean()
         App.Start()
-        Dim Display = GetType(Form1).GetMethod("Display", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Dim Receive = Sub(F As Form1, Bytes As String)
-                          RXCnt = Bytes.Length
-                          Bytes.CopyTo(0, RXArray, 0, Bytes.Length)
-                          Display.Invoke(F, Nothing)
-                      End Sub
         App.Run(Sub(F)
                     numsik = "nastroiki"
                     Received2.Text = ""
-                    Receive(F, "FE A0 07 08 05 ")
+                    App.Receive(F, "FE A0 07 08 05 ")
                 End Sub)
         Assert.Equal("", App.Run(Function(F) F.Txt_adres.Text))
-        App.Run(Sub(F) Receive(F, "01 03 0A 0A 02 02 FD "))
+        App.Run(Sub(F) App.Receive(F, "01 03 0A 0A 02 02 FD "))
         Assert.Equal("A0|7|5|1", App.Run(Function(F) F.Txt_adres.Text & "|" & F.Cmb_zaezd.Text & "|" & F.Cmb_max_post.Text & "|" & F.Cmb_color_post1.SelectedIndex))
         App.Run(Sub(F)
                     numsik = "tablica"
                     Received2.Text = ""
-                    Receive(F, "FE 00 0A F3 10 0C 09 ")
+                    App.Receive(F, "FE 00 0A F3 10 0C 09 ")
                 End Sub)
         Assert.Equal("0|10", App.Run(Function(F) Lbl_Post(3).Text & "|" & F.TextBox1.Text))
     End Sub

@@ -1,0 +1,187 @@
+Imports System.IO
+Imports Microsoft.Win32
+
+''' <summary>The web host jobs, the admin settings kept in the registry, and the analytics window.</summary>
+Public Class HostAndAdminTests
+    Implements IDisposable
+
+    Private Const Registered As String = "[Wash]" & vbCrLf & "Serial=washtest" & vbCrLf
+
+    Public Sub New()
+        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("pay", "0,5")
+        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("free", "60")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        App.Close()
+        Host.Stop()
+    End Sub
+
+    Private Shared Function Config(ByVal Section As String, ByVal Key As String) As String
+        Return New clsIni(Path.Combine(App.Folder, "config.ini")).GetString(Section, Key, "")
+    End Function
+
+    Private Shared Function Admin(ByVal Key As String) As String
+        Return Registry.CurrentUser.OpenSubKey("Software\ParkWash").GetValue(Key, "")
+    End Function
+
+    ''' <summary>A table record: bay, day of this month, start hour and minute, wash time = paid time.</summary>
+    Private Shared Function Record(ByVal Bay As Integer, ByVal Day As Integer, ByVal Hour As Integer, ByVal Minute As Integer, ByVal Minutes As Integer, ByVal Seconds As Integer) As String
+        Return String.Join(" ", {&HF0 + Bay, Day, Date.Now.Month, Hour, Minute, 0, Minutes, Seconds, Minutes, Seconds}.Select(Function(Value) Value.ToString("X2"))) & " "
+    End Function
+
+    Private Shared Sub ReceiveTable(ByVal ParamArray Records As String())
+        App.Run(Sub(F)
+                    numsik = "tablica"
+                    Received2.Text = ""
+                    App.Receive(F, "FE 00 " & (Records.Length * 10).ToString("X2") & " " & String.Concat(Records))
+                End Sub)
+    End Sub
+
+    Private Shared Function Register(ByVal Serial As String) As String
+        App.Run(Sub(F) F.Txt_serial.Text = Serial)
+        App.Post(Sub(F) F.Btn_serial.PerformClick())
+        Return App.Message()
+    End Function
+
+    <Fact>
+    Public Sub RegistrationAcceptsOnlyASerialThatTheHostHas()
+        Host.Start()
+        App.Clean()
+        App.Start()
+        App.Login(Ustanovki.Passwords)
+        App.Run(Sub(F) F.Btn_serial.PerformClick())
+        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.Equal("Нет доступа к серверу или неверный серийный номер", Register("nosuch"))
+        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.Equal("Серийный номер принят", Register("washtest"))
+        Assert.True(App.WaitFor(Function() Config("Wash", "Serial") = "washtest", 5, False), "the serial is not saved")
+        Assert.Equal("False|False|" & s_server & "/wash/washtest/stat/wash.html", App.Run(Function(F) F.Txt_serial.Enabled & "|" & F.Btn_serial.Visible & "|" & Lbl_name.Text))
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationWithoutTheHostSavesNothing()
+        App.Clean()
+        App.Start()
+        App.Login(Ustanovki.Passwords)
+        Assert.Equal("Нет доступа к серверу или неверный серийный номер", Register("washtest"))
+        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.True(App.Run(Function(F) F.Txt_serial.Enabled AndAlso F.Btn_serial.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub TheCatalogueListsTheDayReportsByNameAndGoesUpAtStart()
+        Host.Start()
+        App.Clean(Registered)
+        Directory.CreateDirectory(Path.Combine(App.Folder, "LOG", "HTML"))
+        For Each Day As String In {"14.12.2026", "15.12.2026"}
+            File.WriteAllText(Path.Combine(App.Folder, "LOG", "HTML", Day & ".html"), Day)
+        Next
+        App.Start()
+        Assert.Equal("wash Отправлен", App.Run(Function(F) F.TStatus.Text))
+        Dim Page As String = File.ReadAllText(Path.Combine(Host.Site, "wash", "washtest", "stat", "wash.html"))
+        Assert.Contains("/wash/washtest/stat/14.12.2026.html'>14.12.2026</a>", Page)
+        Assert.Contains("/wash/washtest/stat/15.12.2026.html'>15.12.2026</a>", Page)
+    End Sub
+
+    <Fact>
+    Public Sub TheDayReportGoesUpOrSaysItFailed()
+        App.Clean(Registered)
+        App.Start()
+        ReceiveTable(Record(1, Date.Now.Day, 9, 5, 4, 0))
+        App.Run(Sub(F) F.New_Html())
+        Assert.Equal("Ошибка DAY html", App.Run(Function(F) F.TStatus.Text))
+        Host.Start()
+        App.Run(Sub(F) F.New_Html())
+        Assert.Equal("День Отправлен", App.Run(Function(F) F.TStatus.Text))
+        Dim Report As String = File.ReadAllText(Path.Combine(Host.Site, "wash", "washtest", "stat", Date.Now.ToString("dd.MM.yyyy") & ".html"))
+        Assert.Contains(">09:09:00</td>", Report)
+    End Sub
+
+    <Fact>
+    Public Sub PasswordChangeRefusesAWrongOldOneAndAnEmptyOrMismatchedNewOne()
+        App.Clean()
+        App.Start()
+        App.Login(Ustanovki.Passwords)
+        Dim Stored As String = Admin("Format")
+        For Each Attempt In {({"not it", "a1", "a1"}, "Ошибка! Не правильный старый пароль"), ({Ustanovki.Passwords, "", ""}, "Пароли не совпадают"), ({Ustanovki.Passwords, "a1", "a2"}, "Пароли не совпадают")}
+            App.Run(Sub(F)
+                        F.txt_old_pass.Text = Attempt.Item1(0)
+                        F.txt_n_p1.Text = Attempt.Item1(1)
+                        F.txt_n_p2.Text = Attempt.Item1(2)
+                    End Sub)
+            App.Post(Sub(F) F.Button7.PerformClick())
+            Assert.Equal(Attempt.Item2, App.Message())
+            Assert.True(App.WaitFor(Function(F) F.txt_old_pass.Text = ""), "Button7 did not clear its fields")
+            Assert.Equal(Stored, Admin("Format"))
+            Assert.True(App.Run(Function(F) F.Pan_Admin.Visible))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ANewPasswordAndTheCountersAreKeptAcrossARestart()
+        App.Clean()
+        App.Start()
+        Dim Old As String = Ustanovki.Passwords
+        App.Login(Old)
+        App.Run(Sub(F) F.Button5.PerformClick())
+        Dim Requests As String = App.Run(Function(F) zap)
+        App.Run(Sub(F)
+                    F.txt_old_pass.Text = Old
+                    F.txt_n_p1.Text = "new pass"
+                    F.txt_n_p2.Text = "new pass"
+                End Sub)
+        App.Post(Sub(F) F.Button7.PerformClick())
+        Assert.Equal("Пароль изменён!", App.Message())
+        Assert.True(App.WaitFor(Function(F) Not F.Pan_Admin.Visible))
+        App.Close()
+        Assert.Equal(Requests, Admin("zap"))
+        App.Start()
+        Assert.Equal(Requests, App.Run(Function(F) zap))
+        App.Login(Old)
+        Assert.False(App.Run(Function(F) F.Pan_Admin.Visible))
+        App.Run(Sub(F) Wash_Time_2021.My.MyProject.Forms.frm_pass.txt_pass.Text = "new pass")
+        Assert.True(App.WaitFor(Function(F) F.Pan_Admin.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub TariffAndFreeTimeAreSavedShownAndBilled()
+        App.Clean()
+        App.Start()
+        App.Login(Ustanovki.Passwords)
+        App.Run(Sub(F)
+                    F.TextBox7.Text = ""
+                    F.Cmb_free.Text = "45"
+                    F.Button9.PerformClick()
+                End Sub)
+        Assert.Equal("0,5|60|60", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Cmb_free2.Text))
+        App.Run(Sub(F)
+                    F.TextBox7.Text = "2"
+                    F.Cmb_free.Text = "30"
+                    F.Button9.PerformClick()
+                End Sub)
+        Assert.Equal("2|30|2|30", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Txt_tarif1.Text & "|" & F.Cmb_free2.Text))
+        ' A wash of 1:00 paid for 1:00 is billed (60 - 30) × 2.
+        ReceiveTable(Record(2, Date.Now.Day, 11, 0, 1, 0))
+        Assert.Equal("[11:00]|11:01:00=01:00=01:00=60", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))
+    End Sub
+
+    <Fact>
+    Public Sub AnalyticsListsTheDaysAndTheWashesOfABay()
+        App.Clean()
+        App.Start()
+        ReceiveTable(Record(1, 1, 8, 0, 2, 0), Record(1, 2, 8, 10, 3, 0), Record(1, 2, 9, 50, 12, 30))
+        App.Run(Sub(F) F.АналитикаToolStripMenuItem.PerformClick())
+        Dim Month As String = Date.Now.ToString("MMMM")
+        Dim Days = Function() Wash_Time_2021.My.MyProject.Forms.Form2.tvTree.Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Date.Now.ToString("yyyy")).
+            Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Month).Nodes.Cast(Of TreeNode)
+        Assert.Equal("01:Пост 1|02:Пост 1", App.Run(Function(F) String.Join("|", Days().Select(Function(Node) Node.Text & ":" & String.Join(",", Node.Nodes.Cast(Of TreeNode).Select(Function(Bay) Bay.Text))).OrderBy(Function(Text) Text))))
+        Dim Rows As String = App.Run(Function(F)
+                                         Dim Window = Wash_Time_2021.My.MyProject.Forms.Form2
+                                         Window.tvTree.SelectedNode = Days().Single(Function(Node) Node.Text = "02").Nodes(0)
+                                         Return String.Join("|", Window.ListView1.Items.Cast(Of ListViewItem).Select(Function(Item) String.Join(" ", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(Cell) Cell.Text)))) & "|" & Window.Label6.Text
+                                     End Function)
+        Assert.Equal("1 08:10 08:13:00 03:00 03:00 60|2 09:50 10:02:30 12:30 12:30 345|Итого: 405", Rows)
+    End Sub
+
+End Class
