@@ -11,8 +11,10 @@ Friend Module App
     Private Main As Form1
     Friend ReadOnly Folder As String = Application.StartupPath
 
-    ''' <summary>Clears the saved state that a test sets itself: config.ini and LOG.</summary>
+    ''' <summary>Sets the saved state that a test rests on: config.ini, no LOG, tariff 0,5 and 60 s free.</summary>
     Friend Sub Clean(Optional ByVal Config As String = "")
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("pay", "0,5")
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("free", "60")
         File.WriteAllText(Path.Combine(Folder, "config.ini"), Config)
         If Directory.Exists(Path.Combine(Folder, "LOG")) Then Directory.Delete(Path.Combine(Folder, "LOG"), True)
     End Sub
@@ -33,6 +35,10 @@ Friend Module App
         Received2.Text = ""
     End Sub
 
+    Friend Function Config(ByVal Section As String, ByVal Key As String) As String
+        Return New clsIni(Path.Combine(Folder, "config.ini")).GetString(Section, Key, "")
+    End Function
+
     Friend Sub Start()
         Main = Nothing
         ResetModule()
@@ -52,8 +58,15 @@ Friend Module App
     End Sub
 
     Friend Sub Close()
-        If Main IsNot Nothing AndAlso Ui.IsAlive Then Post(Sub() Main.Close())
-        Assert.True(Ui.Join(20000), "the program did not end: " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(O) O.GetType().Name & "/" & O.Visible & "/" & O.Text)))
+        If Main IsNot Nothing AndAlso Ui.IsAlive Then
+            ' A modal loop that is still ending would take the quit that closing the main window
+            ' posts, and the program's own loop would run on: let it end first.
+            WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(Open) Open.Modal), 10, False)
+            Thread.Sleep(300)
+            Run(Sub(F) F.Refresh())
+            Post(Sub() Main.Close())
+        End If
+        Assert.True(Ui.Join(20000), "the program did not end")
         ' libgdiplus frees fonts through fontconfig, which is not safe beside a UI thread that makes
         ' them: the finalizers run here, while no program runs.
         GC.Collect()

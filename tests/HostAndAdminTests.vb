@@ -7,19 +7,10 @@ Public Class HostAndAdminTests
 
     Private Const Registered As String = "[Wash]" & vbCrLf & "Serial=washtest" & vbCrLf
 
-    Public Sub New()
-        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("pay", "0,5")
-        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("free", "60")
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         App.Close()
         Host.Stop()
     End Sub
-
-    Private Shared Function Config(ByVal Section As String, ByVal Key As String) As String
-        Return New clsIni(Path.Combine(App.Folder, "config.ini")).GetString(Section, Key, "")
-    End Function
 
     Private Shared Function Admin(ByVal Key As String) As String
         Return Registry.CurrentUser.OpenSubKey("Software\ParkWash").GetValue(Key, "")
@@ -51,11 +42,11 @@ Public Class HostAndAdminTests
         App.Start()
         App.Login(Ustanovki.Passwords)
         App.Run(Sub(F) F.Btn_serial.PerformClick())
-        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.Equal("", App.Config("Wash", "Serial"))
         Assert.Equal("Нет доступа к серверу или неверный серийный номер", Register("nosuch"))
-        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.Equal("", App.Config("Wash", "Serial"))
         Assert.Equal("Серийный номер принят", Register("washtest"))
-        Assert.True(App.WaitFor(Function() Config("Wash", "Serial") = "washtest", 5, False), "the serial is not saved")
+        Assert.True(App.WaitFor(Function() App.Config("Wash", "Serial") = "washtest", 5, False), "the serial is not saved")
         Assert.Equal("False|False|" & s_server & "/wash/washtest/stat/wash.html", App.Run(Function(F) F.Txt_serial.Enabled & "|" & F.Btn_serial.Visible & "|" & Lbl_name.Text))
     End Sub
 
@@ -65,8 +56,26 @@ Public Class HostAndAdminTests
         App.Start()
         App.Login(Ustanovki.Passwords)
         Assert.Equal("Нет доступа к серверу или неверный серийный номер", Register("washtest"))
-        Assert.Equal("", Config("Wash", "Serial"))
+        Assert.Equal("", App.Config("Wash", "Serial"))
         Assert.True(App.Run(Function(F) F.Txt_serial.Enabled AndAlso F.Btn_serial.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub TheLinkLabelHandsItsTextToTheShell()
+        App.Clean(Registered)
+        App.Start()
+        Assert.Equal(s_server & "/wash/washtest/stat/wash.html", App.Run(Function(F) Lbl_name.Text))
+        ' What the shell opens here is a script that leaves a mark.
+        Dim Target As String = Path.Combine(Path.GetTempPath(), "washtime-link.sh")
+        Dim Mark As String = Target & ".opened"
+        File.Delete(Mark)
+        File.WriteAllText(Target, "#!/bin/sh" & vbLf & "touch " & Mark & vbLf)
+        Process.Start("chmod", "+x " & Target).WaitForExit()
+        App.Run(Sub(F)
+                    Lbl_name.Text = Target
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Lbl_name, {EventArgs.Empty})
+                End Sub)
+        Assert.True(App.WaitFor(Function() File.Exists(Mark), 5, False), "the shell was not handed the link")
     End Sub
 
     <Fact>

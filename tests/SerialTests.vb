@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 
 ''' <summary>The jobs that talk to the controller stand-in on the serial line.</summary>
 Public Class SerialTests
@@ -7,19 +6,10 @@ Public Class SerialTests
 
     Private Const Saved As String = "[FORM]" & vbCrLf & "PORT=" & Line.Port & vbCrLf & "SAVEPORT=True" & vbCrLf
 
-    Public Sub New()
-        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("pay", "0,5")
-        Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("free", "60")
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         App.Close()
         Line.Stop()
     End Sub
-
-    Private Shared Function Config(ByVal Section As String, ByVal Key As String) As String
-        Return New clsIni(Path.Combine(App.Folder, "config.ini")).GetString(Section, Key, "")
-    End Function
 
     ''' <summary>Starts the program with the saved port connected at start, and the given settings.</summary>
     Private Shared Sub StartConnected(Optional ByVal Settings As String = "")
@@ -45,10 +35,10 @@ Public Class SerialTests
         App.Run(Sub(F) F.COMPortsBox.SelectedItem = Line.Port)
         App.Run(Sub(F) F.Button3.PerformClick())
         Assert.Equal("Конвертер подключен|Отключить|" & Color.LightGreen.ToString(), App.Run(Function(F) F.TlSS1.Text & "|" & F.Button3.Text & "|" & F.RTSLamp.BackColor.ToString()))
-        Assert.Equal(Line.Port, Config("FORM", "PORT"))
+        Assert.Equal(Line.Port, App.Config("FORM", "PORT"))
         App.Run(Sub(F) F.Button3.PerformClick())
         Assert.Equal("Конвертер отключен|Подключить", App.Run(Function(F) F.TlSS1.Text & "|" & F.Button3.Text))
-        Assert.Equal("", Config("FORM", "PORT"))
+        Assert.Equal("", App.Config("FORM", "PORT"))
     End Sub
 
     <Fact>
@@ -121,10 +111,10 @@ Public Class SerialTests
         App.Run(Sub(F) F.Button1.PerformClick())
         Assert.Equal("Вода включена|True|False", App.Run(Function(F) But_Stop(2).Text & "|" & But_Stop(2).Enabled & "|" & But_Pay(2).Enabled))
         Click(Function(F) But_Close(3), "ОК!")
-        Assert.Equal("Пост ЗАКРЫТ|03", App.Run(Function(F) But_Close(3).Text) & "|" & Config("POST3", "Value"))
+        Assert.Equal("Пост ЗАКРЫТ|03", App.Run(Function(F) But_Close(3).Text) & "|" & App.Config("POST3", "Value"))
         App.Run(Sub(F) F.TStatus.Text = "")
         Click(Function(F) But_Close(3), "ОК!")
-        Assert.Equal("Закрыть пост|02", App.Run(Function(F) But_Close(3).Text) & "|" & Config("POST3", "Value"))
+        Assert.Equal("Закрыть пост|02", App.Run(Function(F) But_Close(3).Text) & "|" & App.Config("POST3", "Value"))
     End Sub
 
     <Fact>
@@ -160,7 +150,7 @@ Public Class SerialTests
         App.Run(Sub(F) F.Button4.PerformClick())
         Assert.Equal(App.Run(Function(F) F.tls.Text), App.Run(Function(F) Clipboard.GetText()))
         App.Run(Sub(F) F.Cmb_obnul.SelectedIndex = 2)
-        Assert.Equal("2", Config("FORM", "OBNUL"))
+        Assert.Equal("2", App.Config("FORM", "OBNUL"))
     End Sub
 
     <Fact>
@@ -190,7 +180,7 @@ Public Class SerialTests
                     F.Cmb_siezd.SelectedIndex = 9
                 End Sub)
         App.Close()
-        Assert.Equal("150|120|3|9|5", String.Join("|", {"Left", "Top", "Timer", "Siezd", "MaxPost"}.Select(Function(Key) Config("FORM", Key))))
+        Assert.Equal("150|120|3|9|5", String.Join("|", {"Left", "Top", "Timer", "Siezd", "MaxPost"}.Select(Function(Key) App.Config("FORM", Key))))
         App.Start()
         Assert.Equal("150|120|3|9|5", App.Run(Function(F) F.Left & "|" & F.Top & "|" & F.Cmb_tmr_opros.SelectedIndex & "|" & F.Cmb_siezd.Text & "|" & F.Cmb_max_post.Text))
     End Sub
