@@ -96,7 +96,12 @@ Partial Public Class Form1
     End Sub
 
     Public Sub COM_Opened()
-        COMPort.Open()
+        ' A port that is in use or gone is not opened, and the status says so.
+        Try
+            COMPort.Open()
+        Catch ex As Exception
+            TStatus.Text = "Ошибка открытия COM порта"
+        End Try
 
         If COMPort.IsOpen Then
             COMPort.RtsEnable = True
@@ -108,8 +113,9 @@ Partial Public Class Form1
             TlSS1.Text = "Конвертер подключен"
             TlSS1.ForeColor = Color.Blue
             Button2.Enabled = False
-            ' Timer1 runs only while the port is open.
+            ' Timer1 runs only while the port is open, and the port search stops.
             Timer1.Enabled = True
+            Tmr_Poisk_Com.Enabled = False
         End If
     End Sub
 
@@ -144,7 +150,7 @@ Partial Public Class Form1
                 COM_Opened()
                 ' The port name is stored only while connected and cleared on disconnect, so only
                 ' a port left open is reconnected on the next start.
-                objIniFile.WriteString("FORM", "PORT", COMPortsBox.Text)
+                If COMPort.IsOpen Then objIniFile.WriteString("FORM", "PORT", COMPortsBox.Text)
             End If
         End If
         ttx.Focus()
@@ -172,16 +178,15 @@ Partial Public Class Form1
                 Exit For
             End If
         Next
-        ' The timer keeps searching until auto-connect succeeds, and it keeps running while
+        ' The timer keeps searching until a port is opened, and it keeps running while
         ' auto-connect is switched off.
         If s_start = 1 And CheckBox2.Checked = True Then
             Button3.PerformClick()
-            Tmr_Poisk_Com.Enabled = False
+            Tmr_Poisk_Com.Enabled = Not COMPort.IsOpen
         End If
     End Sub
 
     Private Sub Receiver(sender As Object, e As SerialDataReceivedEventArgs) Handles COMPort.DataReceived
-        b_tx.BackColor = Color.Gainsboro
         On Error Resume Next
         Do
 
@@ -204,18 +209,20 @@ Partial Public Class Form1
                 SpaceCount += 1                                 ' increment the counter
                 SpaceCount = SpaceCount And 31                  ' keep bytes in HEX 'lines' of 32 bytes each
             Loop Until COMPort.BytesToRead = 0
-            ' Invoke blocks until Display has finished on the UI thread, and the outer loop then
-            ' picks up any bytes that arrived meanwhile.
-            Me.Invoke(New MethodInvoker(AddressOf Display))
+            ' BeginInvoke hands Display this part's text on the UI thread without waiting for it,
+            ' as the UI thread may be waiting in COMPort.Close for this handler to end. The outer
+            ' loop then picks up any bytes that arrived meanwhile.
+            Me.BeginInvoke(New Action(Of String)(AddressOf Display), New String(RXArray, 0, RXCnt))
         Loop Until COMPort.BytesToRead = 0
     End Sub
 
-    Private Sub Display()
+    Private Sub Display(ByVal Part As String)
+        b_tx.BackColor = Color.Gainsboro
         b_rx.BackColor = Color.Red
         TmR_Rx.Enabled = True
         Try
 
-            Received2.AppendText(New String(RXArray, 0, RXCnt))
+            Received2.AppendText(Part)
             If numsik = "tablica" Then
                 If Len(Received2.Text) >= 6 Then
                     ' Bytes 2 and 3 form a 16-bit length, high byte first; for example "FE 01 2C"

@@ -105,9 +105,7 @@ Friend Module App
 
     ''' <summary>Hands Display bytes as Receiver leaves them, "XX " each, as if they came from the line.</summary>
     Friend Sub Receive(ByVal Main As Form1, ByVal Bytes As String)
-        RXCnt = Bytes.Length
-        Bytes.CopyTo(0, RXArray, 0, Bytes.Length)
-        GetType(Form1).GetMethod("Display", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, Nothing)
+        GetType(Form1).GetMethod("Display", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Bytes})
     End Sub
 
     ''' <summary>Waits for the program's message box, closes it and hands back its text.</summary>

@@ -39,6 +39,11 @@ Public Class SerialTests
         App.Run(Sub(F) F.Button3.PerformClick())
         Assert.Equal("Конвертер отключен|Подключить", App.Run(Function(F) F.TlSS1.Text & "|" & F.Button3.Text))
         Assert.Equal("", App.Config("FORM", "PORT"))
+        ' A port that is gone by the time it is opened says so and stays unsaved.
+        Line.Stop()
+        App.Run(Sub(F) F.Button3.PerformClick())
+        Assert.Equal("Конвертер отключен|Подключить|Ошибка открытия COM порта", App.Run(Function(F) F.TlSS1.Text & "|" & F.Button3.Text & "|" & F.TStatus.Text))
+        Assert.Equal("", App.Config("FORM", "PORT"))
     End Sub
 
     <Fact>
@@ -50,6 +55,14 @@ Public Class SerialTests
         App.Run(Sub(F) F.Button5.PerformClick())
         Assert.Equal("COM порт закрыт", App.Run(Function(F) F.TStatus.Text))
         Assert.True(App.WaitFor(Function(F) F.TlSS1.Text = "Конвертер подключен"), "Tmr_Poisk_Com did not connect the saved port again")
+        ' Without auto-connect the search runs on; a port then opened by hand stays open past its next tick.
+        App.Run(Sub(F) F.CheckBox2.Checked = False)
+        App.Run(Sub(F) F.Button3.PerformClick())
+        App.Run(Sub(F) F.Button5.PerformClick())
+        App.Run(Sub(F) F.Button3.PerformClick())
+        Threading.Thread.Sleep(4000)
+        Assert.Null(App.FindForm(GetType(ThreadExceptionDialog)))
+        Assert.Equal("Конвертер подключен", App.Run(Function(F) F.TlSS1.Text))
     End Sub
 
     <Fact>
