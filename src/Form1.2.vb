@@ -34,6 +34,7 @@ Partial Public Class Form1
             Dim value3 As String = "tNA14BMoPJMGSg5U8BbYnCU6uBQQQSAS"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
             NewKey3.SetValue("Format", value3)
+            NewKey3.Close()
         End If
         Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", ""))
         For F = 1 To 500
@@ -45,6 +46,7 @@ Partial Public Class Form1
             Dim value3 As String = "60"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
             NewKey3.SetValue("free", value3)
+            NewKey3.Close()
         End If
         Cmb_free2.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60")
         Cmb_free.Text = Cmb_free2.Text
@@ -53,18 +55,18 @@ Partial Public Class Form1
             Dim value3 As String = "0,7"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
             NewKey3.SetValue("pay", value3)
+            NewKey3.Close()
         End If
         Txt_tarif1.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7")
 
         TextBox7.Text = Txt_tarif1.Text
-        ' Splits Date.Now as text, so it only works with a day.month.year date and a space before
-        ' the time, for example "05.03.2021 14:20:00" gives Days "05", Mes "03" and Gods "21". Any
-        ' other culture format throws here, and the log path is built from stale values.
-        Days = Split(Split(Date.Now, " ")(0), ".")(0)
-        Mes = Split(Split(Date.Now, " ")(0), ".")(1)
-        ' Mid from position 3 keeps the last two digits of a four-digit year, so the log file for
-        ' the example above is LOG\05.03.21.txt.
-        Gods = Mid(Split(Split(Date.Now, " ")(0), ".")(2), 3, 2)
+        ' Today's day, month and two-digit year, for example Days "05", Mes "03" and Gods "21" on
+        ' 05.03.2021, whatever the machine's date format.
+        Days = Format(Date.Now, "dd")
+        Mes = Format(Date.Now, "MM")
+        ' The year keeps its last two digits, so the log file for the example above is
+        ' LOG\05.03.21.txt.
+        Gods = Format(Date.Now, "yy")
         T_File = Application.StartupPath & "\LOG\" & Days & "." & Mes & "." & Gods & ".txt"
         ports = objIniFile.GetString("FORM", "PORT", "")
         Cmb_obnul.SelectedIndex = objIniFile.GetString("FORM", "OBNUL", "0")

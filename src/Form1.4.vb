@@ -14,9 +14,8 @@ Partial Public Class Form1
             Al_List(F).Items.Clear()
         Next
 
-        ' Splitting the date text on " " and "." assumes the dd.MM.yyyy short date format.
-        Ddays = Split(Split(Date.Now, " ")(0), ".")(0)
-        MMes = Split(Split(Date.Now, " ")(0), ".")(1)
+        Ddays = Format(Date.Now, "dd")
+        MMes = Format(Date.Now, "MM")
         All_days = Ddays & "." & MMes
 
         ' Each byte comes as two hex digits plus a space, so Bb_byte1 bytes take three characters
@@ -36,20 +35,21 @@ Partial Public Class Form1
             Ddd(6) = Format(Convert.ToInt32(Mid(Received2.Text, Slk + 21, 2), 16), "00")
             Ddd(7) = Format(Convert.ToInt32(Mid(Received2.Text, Slk + 24, 2), 16), "00")
             Ddd(8) = Format(Convert.ToInt32(Mid(Received2.Text, Slk + 27, 2), 16), "00")
-            ' Charge = (Ddd(7)*60 + Ddd(8) - free) * tariff. For example, 05 and 30 with free 30
-            ' and tariff 0.1 give (330 - 30) * 0.1 = 30. Both labels must hold numbers, since
-            ' empty text throws.
-            Ddd(9) = ((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text)
-            Ddd(10) = (((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text)) & " руб."
+            ' Charge = (Ddd(7)*60 + Ddd(8) - free) * tariff, and 0 within the free time. For example,
+            ' 05 and 30 with free 30 and tariff 0.1 give (330 - 30) * 0.1 = 30. Both labels must hold
+            ' numbers, since empty text throws.
+            Ddd(9) = Math.Max(0, ((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text))
+            Ddd(10) = Math.Max(0, (((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text))) & " руб."
             Lbl_Now_Day.Text = Ddd(1) & "." & Ddd(2)
-            Days = Format(Split(Split(Date.Now, " ")(0), ".")(0), "00")
+            Days = Format(Date.Now, "dd")
             Mes = Month(Now)
-            Gods = Mid(Split(Split(Date.Now, " ")(0), ".")(2), 1, 4)
+            Gods = Format(Date.Now, "yyyy")
+            ' The month folder is the record's month; a month later than the PC's is last year's.
+            If CInt(Ddd(2)) > Month(Now) Then Gods = Gods - 1
 
-            Mes2 = Format(Date.Now, "MMMM")
+            Mes2 = Format(DateSerial(Gods, Ddd(2), 1), "MMMM")
 
-            ' Year and month folders come from the PC clock and only the day folder from the
-            ' record, so a record from an earlier month is filed under the current one.
+            ' Month and day folders come from the record, so each record goes under its own day.
             If Dir("LOG\" & Gods, FileAttribute.Normal) = "" Then
                 Directory.CreateDirectory(T_Kat & Gods)
             End If
@@ -75,10 +75,10 @@ Partial Public Class Form1
             Rss4 = Ddd(6)
 
             ' End time is the start hour:minute plus Ddd(5) minutes with one carry, so 14:50 plus
-            ' 15 gives 15:05.
+            ' 15 gives 15:05, and 23:50 plus 15 gives 00:05.
             If Rss2 + Rss3 >= 60 Then
                 Rss5 = Rss2 + Rss3 - 60
-                Rss1 = Rss1 + 1
+                Rss1 = (Rss1 + 1) Mod 24
             Else
                 Rss5 = Rss2 + Rss3
             End If
@@ -112,6 +112,9 @@ Partial Public Class Form1
 
             Min_p = 0
             Sec_p = 0
+            ' A bay with no records in the day file has no minutes.
+            Pp(FF) = 0
+            Lbl_All_Time(FF).Text = "Всего минут: 0"
 
             L_Box1(FF).Items.Clear()
             L_Box2(FF).Items.Clear()

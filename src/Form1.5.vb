@@ -9,9 +9,8 @@ Partial Public Class Form1
         Mins = Split(TimeOfDay, ":")(1)
         Secs = Split(TimeOfDay, ":")(2)
 
-        ' This keeps "dd.MM" from the date string and relies on a day-first format with dots. For
-        ' example, "05.03.2021 14:20:00" gives "05.03".
-        Text1.Text = Split(Split(Date.Now, " ")(0), ".")(0) & "." & Split(Split(Date.Now, " ")(0), ".")(1)
+        ' Today as "dd.MM", for example "05.03", whatever the machine's date format.
+        Text1.Text = Format(Date.Now, "dd.MM")
         ' This parses as (Lbl_Now_Day.Text = Text1.Text) = False, so Pan_oj shows when the stored
         ' day differs from today, unless the admin panel is open.
         If Lbl_Now_Day.Text = Text1.Text = False And Pan_Admin.Visible = False Then
@@ -258,12 +257,11 @@ Partial Public Class Form1
         Tmp_zap = 0
         TStatus.Text = "Синхронизация"
 
-        ' The date sent is YY MM DD hh mm in hex, and seconds are not sent. This relies on a
-        ' dd.MM.yyyy date string.
-        Days = Split(Split(Date.Now, " ")(0), ".")(0)
-        Mes = Split(Split(Date.Now, " ")(0), ".")(1)
+        ' The date sent is YY MM DD hh mm in hex, and seconds are not sent.
+        Days = Format(Date.Now, "dd")
+        Mes = Format(Date.Now, "MM")
         ' This takes the last two digits of the year: 2021 gives 21, which is sent as "15".
-        Gods = Mid(Split(Split(Date.Now, " ")(0), ".")(2), 3, 2)
+        Gods = Format(Date.Now, "yy")
         If Len(Hex(Gods)) = 1 Then : Dr1 = "0" & Hex(Gods) : Else : Dr1 = Hex(Gods) : End If
         If Len(Hex(Mes)) = 1 Then : Dr2 = "0" & Hex(Mes) : Else : Dr2 = Hex(Mes) : End If
         If Len(Hex(Days)) = 1 Then : Dr3 = "0" & Hex(Days) : Else : Dr3 = Hex(Days) : End If
@@ -319,7 +317,7 @@ Partial Public Class Form1
         Adds_Super_html("<html><head><meta http-equiv=Content-Type content= text/html; charset=Windows-1251 /><title>WEB Сервер БСР-5 </title>")
         Adds_Super_html("<link rel='shortcut icon' href='http://" & s_server & "/_w/favicon.ico' type='; Image / X - Icon; '>")
         Adds_Super_html("<meta http-equiv=refresh content=15></head><body>")
-        Adds_Super_html("<img alt= height=120 src=http://" & s_server & "/_w/w_logos.png")
+        Adds_Super_html("<img alt='' height=120 src='http://" & s_server & "/_w/w_logos.png'>")
         Adds_Super_html("</br><table border='0' cellpadding='0' cellspacing='0' style='width: 200px'><tbody>")
 
         Dim dir As String = "<tr><td style='text-align: center;'><a href='http://" & s_server & "/wash/" & Txt_serial.Text & "/stat/" ' Текст записи <td в каталоге
@@ -351,8 +349,9 @@ Partial Public Class Form1
         My.Computer.FileSystem.WriteAllText("wash.html", html_file2, False)
 
         Try
-            ' A failed upload only changes the status text, and the local file stays.
-            My.Computer.Network.UploadFile("wash.html", "ftp://ftp.parkhost.example/wash/" & Txt_serial.Text & "/stat/wash.html", "ftp_user", "FTP_PASSWORD", False, 500)
+            ' A failed upload only changes the status text, and the local file stays. The host's
+            ' account is the one config.ini names under the host.
+            My.Computer.Network.UploadFile("wash.html", "ftp://ftp.parkhost.example/wash/" & Txt_serial.Text & "/stat/wash.html", objIniFile.GetString("ftp.parkhost.example", "User", ""), objIniFile.GetString("ftp.parkhost.example", "Password", ""), False, 500)
             TStatus.Text = "wash Отправлен"
         Catch ex As Exception
             TStatus.Text = "wash.html"

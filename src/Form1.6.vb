@@ -15,7 +15,7 @@ Partial Public Class Form1
         Adds_html("<link rel='shortcut icon' href='http://" & s_server & "/_w/favicon.ico' type='; Image / X - Icon; '>")
         ' The page reloads itself every 15 seconds.
         Adds_html("<meta http-equiv=refresh content=15></head><body>")
-        Adds_html("<img alt= height=120 src=http://" & s_server & "/_w/w_logos.png")
+        Adds_html("<img alt='' height=120 src='http://" & s_server & "/_w/w_logos.png'>")
         Adds_html("<br/><table border='0' cellpadding='0' cellspacing='0' style='width: 550px; height: 50px'><tbody>")
         Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'><b>ОТЧЁТ ДНЕВНОЙ</b></font></td></tr>")
 
@@ -50,7 +50,7 @@ Partial Public Class Form1
                     ' second 20:30 give 45+20=65, so the result is 11:05:30.
                     If Rss2 + Rss3 >= 60 Then
                         Rss5 = Rss2 + Rss3 - 60
-                        Rss1 = Rss1 + 1
+                        Rss1 = (Rss1 + 1) Mod 24
                     Else
                         Rss5 = Rss2 + Rss3
                     End If
@@ -65,14 +65,14 @@ Partial Public Class Form1
         Adds_html("</body></html>")
 
 
-        ' The name is the date part of the current date's string form, so one file per day, and it
-        ' follows the machine's date format. A later run the same day overwrites it.
-        SaveFileName = T_Kat & "HTML\" & Split(DateTime.Now, " ")(0)
+        ' The name is today's date as dd.MM.yyyy, so one file per day. A later run the same day
+        ' overwrites it.
+        SaveFileName = T_Kat & "HTML\" & Format(DateTime.Now, "dd.MM.yyyy")
         My.Computer.FileSystem.WriteAllText(SaveFileName & ".html", html_file, False)
         Try
             ' No progress dialog is shown and the timeout is 500 ms. The remote name repeats the
-            ' local date name.
-            My.Computer.Network.UploadFile(SaveFileName & ".html", "ftp://files.example/wash/" & Txt_serial.Text & "/stat/" & Split(DateTime.Now, " ")(0) & ".html", "ftp_user", "FTP_PASSWORD_PLACEHOLDER", False, 500)
+            ' local date name, and the host's account is the one config.ini names under the host.
+            My.Computer.Network.UploadFile(SaveFileName & ".html", "ftp://files.example/wash/" & Txt_serial.Text & "/stat/" & Format(DateTime.Now, "dd.MM.yyyy") & ".html", objIniFile.GetString("files.example", "User", ""), objIniFile.GetString("files.example", "Password", ""), False, 500)
             TStatus.Text = "День Отправлен"
         Catch ex As Exception
             TStatus.Text = "Ошибка DAY html"
@@ -110,6 +110,7 @@ Partial Public Class Form1
                 regKey = My.Computer.Registry.CurrentUser
                 regKey = regKey.CreateSubKey("Software\ParkWash")
                 regKey.SetValue("Format", Passwords)
+                regKey.Close()
                 ' Reads the stored value back and decrypts it, so Passwords ends up holding the
                 ' plain new password, the form the old-password check compares against.
                 Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", ""))

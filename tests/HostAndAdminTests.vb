@@ -5,7 +5,9 @@ Imports Microsoft.Win32
 Public Class HostAndAdminTests
     Implements IDisposable
 
-    Private Const Registered As String = "[Wash]" & vbCrLf & "Serial=washtest" & vbCrLf
+    Private Const Registered As String = "[Wash]" & vbCrLf & "Serial=washtest" & vbCrLf &
+        "[ftp.parkhost.example]" & vbCrLf & "User=ftp_user" & vbCrLf & "Password=FTP_PASSWORD" & vbCrLf &
+        "[files.example]" & vbCrLf & "User=ftp_user" & vbCrLf & "Password=FTP_PASSWORD_PLACEHOLDER" & vbCrLf
 
     Public Sub Dispose() Implements IDisposable.Dispose
         App.Close()
@@ -16,9 +18,9 @@ Public Class HostAndAdminTests
         Return Registry.CurrentUser.OpenSubKey("Software\ParkWash").GetValue(Key, "")
     End Function
 
-    ''' <summary>A table record: bay, day of this month, start hour and minute, wash time = paid time.</summary>
-    Private Shared Function Record(ByVal Bay As Integer, ByVal Day As Integer, ByVal Hour As Integer, ByVal Minute As Integer, ByVal Minutes As Integer, ByVal Seconds As Integer) As String
-        Return String.Join(" ", {&HF0 + Bay, Day, Date.Now.Month, Hour, Minute, 0, Minutes, Seconds, Minutes, Seconds}.Select(Function(Value) Value.ToString("X2"))) & " "
+    ''' <summary>A table record: bay, day of this month (or of the month Back months ago), start hour and minute, wash time = paid time.</summary>
+    Private Shared Function Record(ByVal Bay As Integer, ByVal Day As Integer, ByVal Hour As Integer, ByVal Minute As Integer, ByVal Minutes As Integer, ByVal Seconds As Integer, Optional ByVal Back As Integer = 0) As String
+        Return String.Join(" ", {&HF0 + Bay, Day, Date.Now.AddMonths(-Back).Month, Hour, Minute, 0, Minutes, Seconds, Minutes, Seconds}.Select(Function(Value) Value.ToString("X2"))) & " "
     End Function
 
     Private Shared Sub ReceiveTable(ByVal ParamArray Records As String())
@@ -105,6 +107,11 @@ Public Class HostAndAdminTests
         Assert.Equal("День Отправлен", App.Run(Function(F) F.TStatus.Text))
         Dim Report As String = File.ReadAllText(Path.Combine(Host.Site, "wash", "washtest", "stat", Date.Now.ToString("dd.MM.yyyy") & ".html"))
         Assert.Contains(">09:09:00</td>", Report)
+        Assert.Contains("<img alt='' height=120 src='http://" & s_server & "/_w/w_logos.png'>", Report)
+        ' The account is the one config.ini names for the host.
+        Call New clsIni(Path.Combine(App.Folder, "config.ini")).WriteString("files.example", "Password", "not it")
+        App.Run(Sub(F) F.New_Html())
+        Assert.Equal("Ошибка DAY html", App.Run(Function(F) F.TStatus.Text))
     End Sub
 
     <Fact>
@@ -173,6 +180,9 @@ Public Class HostAndAdminTests
         ' A wash of 1:00 paid for 1:00 is billed (60 - 30) × 2.
         ReceiveTable(Record(2, Date.Now.Day, 11, 0, 1, 0))
         Assert.Equal("[11:00]|11:01:00=01:00=01:00=60", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))
+        ' A wash within the free time costs nothing.
+        ReceiveTable(Record(2, Date.Now.Day, 11, 5, 0, 20))
+        Assert.EndsWith("|11:05:20=00:20=00:20=0", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))
     End Sub
 
     <Fact>
@@ -180,14 +190,18 @@ Public Class HostAndAdminTests
         App.Clean()
         App.Start()
         ReceiveTable(Record(1, 1, 8, 0, 2, 0), Record(1, 2, 8, 10, 3, 0), Record(1, 2, 9, 50, 12, 30))
+        ' A record of last month, still in the table, goes to last month's folder; its day has no bay 1.
+        ReceiveTable(Record(2, 3, 8, 0, 1, 0, 1))
+        Assert.Equal("Всего минут: 0|ОБЩЕЕ КОЛИЧЕСТВО МИНУТ: 1", App.Run(Function(F) Lbl_All_Time(1).Text & "|" & All_Col_Min.Text))
         App.Run(Sub(F) F.АналитикаToolStripMenuItem.PerformClick())
-        Dim Month As String = Date.Now.ToString("MMMM")
-        Dim Days = Function() Wash_Time_2021.My.MyProject.Forms.Form2.tvTree.Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Date.Now.ToString("yyyy")).
-            Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Month).Nodes.Cast(Of TreeNode)
-        Assert.Equal("01:Пост 1|02:Пост 1", App.Run(Function(F) String.Join("|", Days().Select(Function(Node) Node.Text & ":" & String.Join(",", Node.Nodes.Cast(Of TreeNode).Select(Function(Bay) Bay.Text))).OrderBy(Function(Text) Text))))
+        Dim Days = Function(Back As Integer) Wash_Time_2021.My.MyProject.Forms.Form2.tvTree.Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Date.Now.AddMonths(-Back).ToString("yyyy")).
+            Nodes.Cast(Of TreeNode).Single(Function(Node) Node.Text = Date.Now.AddMonths(-Back).ToString("MMMM")).Nodes.Cast(Of TreeNode)
+        Dim Listed = Function(Back As Integer) App.Run(Function(F) String.Join("|", Days(Back).Select(Function(Node) Node.Text & ":" & String.Join(",", Node.Nodes.Cast(Of TreeNode).Select(Function(Bay) Bay.Text))).OrderBy(Function(Text) Text)))
+        Assert.Equal("01:Пост 1|02:Пост 1", Listed(0))
+        Assert.Equal("03:Пост 2", Listed(1))
         Dim Rows As String = App.Run(Function(F)
                                          Dim Window = Wash_Time_2021.My.MyProject.Forms.Form2
-                                         Window.tvTree.SelectedNode = Days().Single(Function(Node) Node.Text = "02").Nodes(0)
+                                         Window.tvTree.SelectedNode = Days(0).Single(Function(Node) Node.Text = "02").Nodes(0)
                                          Return String.Join("|", Window.ListView1.Items.Cast(Of ListViewItem).Select(Function(Item) String.Join(" ", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(Cell) Cell.Text)))) & "|" & Window.Label6.Text
                                      End Function)
         Assert.Equal("1 08:10 08:13:00 03:00 03:00 60|2 09:50 10:02:30 12:30 12:30 345|Итого: 405", Rows)
