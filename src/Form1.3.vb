@@ -178,11 +178,10 @@ Partial Public Class Form1
                 Exit For
             End If
         Next
-        ' The timer keeps searching until a port is opened, and it keeps running while
-        ' auto-connect is switched off.
+        ' The timer keeps searching until a port is opened (COM_Opened stops it), and it keeps
+        ' running while auto-connect is switched off.
         If s_start = 1 And CheckBox2.Checked = True Then
             Button3.PerformClick()
-            Tmr_Poisk_Com.Enabled = Not COMPort.IsOpen
         End If
     End Sub
 

@@ -39,7 +39,7 @@ Partial Public Class Form1
             ' 05 and 30 with free 30 and tariff 0.1 give (330 - 30) * 0.1 = 30. Both labels must hold
             ' numbers, since empty text throws.
             Ddd(9) = Math.Max(0, ((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text))
-            Ddd(10) = Math.Max(0, (((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text))) & " руб."
+            Ddd(10) = Ddd(9) & " руб."
             Lbl_Now_Day.Text = Ddd(1) & "." & Ddd(2)
             Days = Format(Date.Now, "dd")
             Mes = Month(Now)
