@@ -1,8 +1,5 @@
 Imports System.IO
-Imports Microsoft.VisualBasic.FileIO
-Imports System.IO.Ports
 Imports System.Threading
-Imports System.Text
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,5 @@
 Imports System.Threading.Thread
 Imports System.IO.Ports
-Imports System.Runtime.InteropServices
-Imports System.Threading
-Imports System.Reflection
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

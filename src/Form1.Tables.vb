@@ -1,6 +1,4 @@
 Imports System.IO
-Imports Wash_Time_2021.Ustanovki
-Imports System.IO.Ports
 Imports System.Text
 
 Partial Public Class Form1
