@@ -359,7 +359,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Function Adds_html(ByVal data As String)
+    Sub Adds_html(ByVal data As String)
 
         ' There is no separator before the first item, so the caller must clear html_file before
         ' starting a new page.
@@ -369,8 +369,8 @@ Partial Public Class Form1
             html_file = html_file & vbCrLf & data
         End If
 
-    End Function
-    Function Adds_Super_html(ByVal data As String)
+    End Sub
+    Sub Adds_Super_html(ByVal data As String)
 
         If html_file2 = "" Then
             html_file2 = data
@@ -378,7 +378,7 @@ Partial Public Class Form1
             html_file2 = html_file2 & vbCrLf & data
         End If
 
-    End Function
+    End Sub
     Sub Export_start2()
 
 
