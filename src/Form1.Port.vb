@@ -320,10 +320,8 @@ Partial Public Class Form1
         ' 15 characters. For example, post 2 starts at 19, with hours at 22, minutes at 25, water
         ' at 28 and paid at 31.
         Cnt_d = 4
-        Dim Q As Byte
         ' Only the first Max_Post posts are parsed, and higher posts keep their previous display.
-        Q = Max_Post
-        For FF = 1 To Q
+        For FF = 1 To Max_Post
             If Convert.ToInt32(Mid(Received2.Text, Cnt_d, 2), 16) = 0 Then      'если на посту нет машины всё очищаем
                 Pict(FF).Image = My.Resources.null
                 Pict(FF).Visible = False
@@ -361,9 +359,6 @@ Partial Public Class Form1
             End If
             Cnt_d = Cnt_d + 15
         Next
-        Exit Sub
-        TStatus.Text = "Ошибка приёма данных"
-        Resume Next
     End Sub
 
 End Class

@@ -1,8 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'Является обязательной для конструктора форм Windows Forms
-
 #Region "ФОРМИРОВАНИЕ НАЗВАНИЯ SERVER"
     ''' <summary>
     ''' Rebuilds the whole page in html_file from empty. Bays with no rows get no table.
