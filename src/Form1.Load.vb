@@ -28,9 +28,8 @@ Partial Public Class Form1
         ' default is written both for a missing key and for an empty value. An existing value is
         ' never overwritten.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", "") = "" Then
-            Dim value3 As String = "tNA14BMoPJMGSg5U8BbYnCU6uBQQQSAS"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("Format", value3)
+            NewKey3.SetValue("Format", "tNA14BMoPJMGSg5U8BbYnCU6uBQQQSAS")
             NewKey3.Close()
         End If
         Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", ""))
@@ -40,18 +39,16 @@ Partial Public Class Form1
         ' The "60" default covers only a missing value, while the comparison with "" also catches
         ' a missing key or a stored empty string.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60") = "" Then
-            Dim value3 As String = "60"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("free", value3)
+            NewKey3.SetValue("free", "60")
             NewKey3.Close()
         End If
         Cmb_free2.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60")
         Cmb_free.Text = Cmb_free2.Text
         ' The default tariff uses a comma as its decimal separator.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7") = "" Then
-            Dim value3 As String = "0,7"
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("pay", value3)
+            NewKey3.SetValue("pay", "0,7")
             NewKey3.Close()
         End If
         Txt_tarif1.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7")
@@ -316,7 +313,7 @@ Vihod:
                 .Left = 24
                 .TextAlign = ContentAlignment.TopCenter
                 .ForeColor = Color.DeepPink
-                .Text = "ПОСТ " & CStr(i)
+                .Text = "ПОСТ " & i
                 .Font = New Font("Tahoma", 10, FontStyle.Bold)
             End With
             Sect_Name(i).Show()
@@ -577,7 +574,7 @@ Vihod:
         TStatus.Text = "Отправка данных"
         ' Bays 1 to 8 become the final byte 00 to 07. The single "0" prefix is only correct while
         ' the bay index stays below 10.
-        Transmitted.Text = "FF A0 CA 0" & CStr(DF_Count - 1)
+        Transmitted.Text = "FF A0 CA 0" & DF_Count - 1
         A_sands()
     End Sub
 #End Region

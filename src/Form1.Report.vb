@@ -82,13 +82,11 @@ Partial Public Class Form1
     ''' </summary>
     Function PasswordEncrypting(pass As String) As String
         Dim crypto As New MainEnCryptingClass("100200")
-        Dim myCrypt$ = crypto.EncryptData(pass)
-        Return myCrypt
+        Return crypto.EncryptData(pass)
     End Function
     Function PasswordDecrypt(pass As String) As String
         Dim crypto As New MainEnCryptingClass("100200")
-        Dim myCrypt$ = crypto.DecryptData(pass)
-        Return myCrypt
+        Return crypto.DecryptData(pass)
     End Function
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         If txt_old_pass.Text <> Passwords Then
@@ -102,9 +100,7 @@ Partial Public Class Form1
             ElseIf txt_n_p1.Text = txt_n_p2.Text Then
                 Passwords = PasswordEncrypting(txt_n_p1.Text)
 
-                Dim regKey As Microsoft.Win32.RegistryKey
-                regKey = My.Computer.Registry.CurrentUser
-                regKey = regKey.CreateSubKey("Software\ParkWash")
+                Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
                 regKey.SetValue("Format", Passwords)
                 regKey.Close()
                 ' Reads the stored value back and decrypts it, so Passwords ends up holding the

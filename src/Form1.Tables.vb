@@ -160,7 +160,7 @@ Partial Public Class Form1
 
             Next
 
-            Lbl_Post(FF).Text = (Al_List(FF).Items.Count)
+            Lbl_Post(FF).Text = Al_List(FF).Items.Count
 
         Next
 
