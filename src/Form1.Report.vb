@@ -20,7 +20,7 @@ Partial Public Class Form1
         Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Установленный тариф за 1 сек.: <b>" & Txt_tarif1.Text & "</b> руб.</font></td></tr>")
         Adds_html("</tbody></table><br/>")
         Dim SaveFileName As String
-        For FF = 1 To Max_post
+        For FF = 1 To Max_Post
             If LB_HTML(FF).Items.Count <> 0 Then
                 Adds_html("<table border='1' cellpadding='0' cellspacing='0' style='width: 550px; height: 50px'>")
                 Adds_html("<tbody><tr>")
