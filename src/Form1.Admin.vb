@@ -117,12 +117,12 @@ Partial Public Class Form1
                     ' Total minus the free allowance gives the billable amount. For example,
                     ' "05:00" is 300; with free 60 that leaves 240, and at tariff 2 the charge is
                     ' "480 р.".
-                    If R_temp3 + R_temp4 - Cmb_free2.Text > 0 Then
-                        Lab_Oplata(FF).Text = R_temp3 + R_temp4 - Cmb_free2.Text
+                    If R_temp3 + R_temp4 - Lbl_free.Text > 0 Then
+                        Lab_Oplata(FF).Text = R_temp3 + R_temp4 - Lbl_free.Text
 
                         ' A non-numeric tariff is ignored and the previous charge text stays.
                         Try
-                            Lab_Pay(FF).Text = Lab_Oplata(FF).Text * Txt_tarif1.Text & " р."
+                            Lab_Pay(FF).Text = Lab_Oplata(FF).Text * Lbl_tarif.Text & " р."
 
                         Catch ex As Exception
 
@@ -173,10 +173,10 @@ Partial Public Class Form1
             ' Both values are stored only when the tariff box is not empty. The free value is
             ' saved even if its box is blank.
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("free", Cmb_free.Text)
-            Cmb_free2.Text = Cmb_free.Text
+            Lbl_free.Text = Cmb_free.Text
 
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash").SetValue("pay", TextBox7.Text)
-            Txt_tarif1.Text = TextBox7.Text
+            Lbl_tarif.Text = TextBox7.Text
 
 
         End If

@@ -22,11 +22,11 @@ Partial Class Form1
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents StatusStrip2 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents Txt_tarif1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Lbl_tarif As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tls As System.Windows.Forms.Label
     Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents Cmb_free2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Lbl_free As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripStatusLabel5 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents Transmitted As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lbl_zapr As System.Windows.Forms.ToolStripStatusLabel
@@ -82,10 +82,10 @@ Partial Class Form1
         Me.Ttime = New System.Windows.Forms.ToolStripStatusLabel()
         Me.TStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.Txt_tarif1 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Lbl_tarif = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel2 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel3 = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.Cmb_free2 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.Lbl_free = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripStatusLabel5 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.Transmitted = New System.Windows.Forms.ToolStripStatusLabel()
         Me.lbl_zapr = New System.Windows.Forms.ToolStripStatusLabel()
@@ -228,7 +228,7 @@ Partial Class Form1
         '
         'StatusStrip2
         '
-        Me.StatusStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel1, Me.Txt_tarif1, Me.ToolStripStatusLabel2, Me.ToolStripStatusLabel3, Me.Cmb_free2, Me.ToolStripStatusLabel5, Me.Transmitted, Me.lbl_zapr, Me.lbl_c_timer})
+        Me.StatusStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel1, Me.Lbl_tarif, Me.ToolStripStatusLabel2, Me.ToolStripStatusLabel3, Me.Lbl_free, Me.ToolStripStatusLabel5, Me.Transmitted, Me.lbl_zapr, Me.lbl_c_timer})
         Me.StatusStrip2.Name = "StatusStrip2"
         Me.StatusStrip2.Size = New System.Drawing.Size(925, 22)
         '
@@ -237,10 +237,10 @@ Partial Class Form1
         Me.ToolStripStatusLabel1.Name = "ToolStripStatusLabel1"
         Me.ToolStripStatusLabel1.Text = "Тариф:"
         '
-        'Txt_tarif1
+        'Lbl_tarif
         '
-        Me.Txt_tarif1.Name = "Txt_tarif1"
-        Me.Txt_tarif1.Text = ""
+        Me.Lbl_tarif.Name = "Lbl_tarif"
+        Me.Lbl_tarif.Text = ""
         '
         'ToolStripStatusLabel2
         '
@@ -252,10 +252,10 @@ Partial Class Form1
         Me.ToolStripStatusLabel3.Name = "ToolStripStatusLabel3"
         Me.ToolStripStatusLabel3.Text = "Бесплатно:"
         '
-        'Cmb_free2
+        'Lbl_free
         '
-        Me.Cmb_free2.Name = "Cmb_free2"
-        Me.Cmb_free2.Text = ""
+        Me.Lbl_free.Name = "Lbl_free"
+        Me.Lbl_free.Text = ""
         '
         'ToolStripStatusLabel5
         '

@@ -43,17 +43,17 @@ Partial Public Class Form1
             NewKey3.SetValue("free", "60")
             NewKey3.Close()
         End If
-        Cmb_free2.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60")
-        Cmb_free.Text = Cmb_free2.Text
+        Lbl_free.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60")
+        Cmb_free.Text = Lbl_free.Text
         ' The default tariff uses a comma as its decimal separator.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7") = "" Then
             Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
             NewKey3.SetValue("pay", "0,7")
             NewKey3.Close()
         End If
-        Txt_tarif1.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7")
+        Lbl_tarif.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7")
 
-        TextBox7.Text = Txt_tarif1.Text
+        TextBox7.Text = Lbl_tarif.Text
         ' Today's day, month and two-digit year, for example Days "05", Mes "03" and Gods "21" on
         ' 05.03.2021, whatever the machine's date format.
         Days = Format(Date.Now, "dd")

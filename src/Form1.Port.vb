@@ -66,7 +66,7 @@ Partial Public Class Form1
         objIniFile.WriteString("FORM", "Timer", Cmb_tmr_opros.SelectedIndex)
         objIniFile.WriteString("FORM", "MaxPost", Cmb_max_post.SelectedIndex)
         objIniFile.WriteString("FORM", "NumPost", Cmb_num_post2.SelectedIndex)
-        objIniFile.WriteString("FORM", "Tarif", Txt_tarif1.Text)
+        objIniFile.WriteString("FORM", "Tarif", Lbl_tarif.Text)
 
         objIniFile.WriteString("FORM", "Zaezd", Cmb_zaezd.SelectedIndex)
         objIniFile.WriteString("FORM", "Siezd", Cmb_siezd.SelectedIndex)

@@ -16,8 +16,8 @@ Partial Public Class Form1
         Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'><b>ОТЧЁТ ДНЕВНОЙ</b></font></td></tr>")
 
         Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Дата " & DateTime.Now & "</font></td></tr>")
-        Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Бесплатное установленное время: <b>" & Cmb_free2.Text & "</b> сек.</font></td></tr>")
-        Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Установленный тариф за 1 сек.: <b>" & Txt_tarif1.Text & "</b> руб.</font></td></tr>")
+        Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Бесплатное установленное время: <b>" & Lbl_free.Text & "</b> сек.</font></td></tr>")
+        Adds_html("<tr><td style='text-align: center;'><font face='Tahoma, Geneva, sans-serif'>Установленный тариф за 1 сек.: <b>" & Lbl_tarif.Text & "</b> руб.</font></td></tr>")
         Adds_html("</tbody></table><br/>")
         Dim SaveFileName As String
         For FF = 1 To Max_Post

@@ -36,7 +36,7 @@ Partial Public Class Form1
             ' Charge = (Ddd(7)*60 + Ddd(8) - free) * tariff, and 0 within the free time. For example,
             ' 05 and 30 with free 30 and tariff 0.1 give (330 - 30) * 0.1 = 30. Both labels must hold
             ' numbers, since empty text throws.
-            Ddd(9) = Math.Max(0, ((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Cmb_free2.Text) * CDbl(Txt_tarif1.Text))
+            Ddd(9) = Math.Max(0, ((CDbl(Ddd(7)) * 60 + CDbl(Ddd(8))) - Lbl_free.Text) * CDbl(Lbl_tarif.Text))
             Ddd(10) = Ddd(9) & " руб."
             Lbl_Now_Day.Text = Ddd(1) & "." & Ddd(2)
             Days = Format(Date.Now, "dd")

@@ -170,13 +170,13 @@ Public Class HostAndAdminTests
                     F.Cmb_free.Text = "45"
                     F.Button9.PerformClick()
                 End Sub)
-        Assert.Equal("0,5|60|60", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Cmb_free2.Text))
+        Assert.Equal("0,5|60|60", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Lbl_free.Text))
         App.Run(Sub(F)
                     F.TextBox7.Text = "2"
                     F.Cmb_free.Text = "30"
                     F.Button9.PerformClick()
                 End Sub)
-        Assert.Equal("2|30|2|30", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Txt_tarif1.Text & "|" & F.Cmb_free2.Text))
+        Assert.Equal("2|30|2|30", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Lbl_tarif.Text & "|" & F.Lbl_free.Text))
         ' A wash of 1:00 paid for 1:00 is billed (60 - 30) × 2.
         ReceiveTable(Record(2, Date.Now.Day, 11, 0, 1, 0))
         Assert.Equal("[11:00]|11:01:00=01:00=01:00=60", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))

@@ -18,8 +18,8 @@ Public Class StartTests
         Assert.Equal("4", App.Run(Function(F) F.Cmb_max_post.Text))
         Assert.Equal(462 + 22, App.Run(Function(F) F.Width))
         Assert.Equal(462 + 8, App.Run(Function(F) F.Panel1.Width))
-        Assert.Equal("1,5", App.Run(Function(F) F.Txt_tarif1.Text))
-        Assert.Equal("30", App.Run(Function(F) F.Cmb_free2.Text))
+        Assert.Equal("1,5", App.Run(Function(F) F.Lbl_tarif.Text))
+        Assert.Equal("30", App.Run(Function(F) F.Lbl_free.Text))
         Assert.False(App.Run(Function(F) F.Pan_Admin.Visible))
     End Sub
 
