@@ -60,12 +60,12 @@ Partial Public Class Form1
                 Directory.CreateDirectory(T_Kat & Gods & "\" & Mes2 & "\" & Ddd(1))
             End If
 
-            Publ_file = Application.StartupPath & "\LOG\" & Gods & "\" & Mes2 & "\" & Ddd(1)
+            Day_folder = Application.StartupPath & "\LOG\" & Gods & "\" & Mes2 & "\" & Ddd(1)
 
-            Dim cFile1 = New clsIni(Publ_file & "\Пост 1.ini")
-            Dim cFile2 = New clsIni(Publ_file & "\Пост 2.ini")
-            Dim cFile3 = New clsIni(Publ_file & "\Пост 3.ini")
-            Dim cFile4 = New clsIni(Publ_file & "\Пост 4.ini")
+            Dim cFile1 = New clsIni(Day_folder & "\Пост 1.ini")
+            Dim cFile2 = New clsIni(Day_folder & "\Пост 2.ini")
+            Dim cFile3 = New clsIni(Day_folder & "\Пост 3.ini")
+            Dim cFile4 = New clsIni(Day_folder & "\Пост 4.ini")
 
             Rss1 = Ddd(3)
             Rss2 = Ddd(4)
@@ -119,7 +119,7 @@ Partial Public Class Form1
             LB_HTML(FF).Items.Clear()
             Pokaz(FF).Items.Clear()
 
-            If IO.File.Exists(Publ_file & "\" & "Пост " & FF & ".ini") Then Pokaz(FF).Items.AddRange(File.ReadAllLines(Publ_file & "\" & "Пост " & FF & ".ini", Encoding.Default))
+            If IO.File.Exists(Day_folder & "\" & "Пост " & FF & ".ini") Then Pokaz(FF).Items.AddRange(File.ReadAllLines(Day_folder & "\" & "Пост " & FF & ".ini", Encoding.Default))
 
             For d = 0 To Pokaz(FF).Items.Count - 1
                 ' Selecting each row is how .Text reads the line, and it also raises the list's

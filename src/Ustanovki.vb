@@ -15,7 +15,7 @@ Module Ustanovki
     Public Chas, Mins, Secs, T_File, Tmp_File As String
     Public di As DirectoryInfo = New DirectoryInfo(T_Kat & "HTML\")
     Public Rss1, Rss2, Rss3, Rss4, Rss5 As Byte
-    Public Publ_file As String
+    Public Day_folder As String
     Public RXCnt As Integer
     ''' <summary>
     ''' VB array bounds are inclusive: 2048 characters, indices 0 to 2047.

@@ -179,10 +179,10 @@ Public Class HostAndAdminTests
         Assert.Equal("2|30|2|30", Admin("pay") & "|" & Admin("free") & "|" & App.Run(Function(F) F.Lbl_tarif.Text & "|" & F.Lbl_free.Text))
         ' A wash of 1:00 paid for 1:00 is billed (60 - 30) × 2.
         ReceiveTable(Record(2, Date.Now.Day, 11, 0, 1, 0))
-        Assert.Equal("[11:00]|11:01:00=01:00=01:00=60", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))
+        Assert.Equal("[11:00]|11:01:00=01:00=01:00=60", String.Join("|", File.ReadAllLines(Path.Combine(Day_folder, "Пост 2.ini"))))
         ' A wash within the free time costs nothing.
         ReceiveTable(Record(2, Date.Now.Day, 11, 5, 0, 20))
-        Assert.EndsWith("|11:05:20=00:20=00:20=0", String.Join("|", File.ReadAllLines(Path.Combine(Publ_file, "Пост 2.ini"))))
+        Assert.EndsWith("|11:05:20=00:20=00:20=0", String.Join("|", File.ReadAllLines(Path.Combine(Day_folder, "Пост 2.ini"))))
     End Sub
 
     <Fact>
