@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Microsoft.Win32
 
-''' <summary>The web host jobs, the admin settings kept in the registry, and the analytics window.</summary>
+''' <summary>Registration and uploads to the web host, the admin settings kept in the registry, and the analytics window.</summary>
 Public Class HostAndAdminTests
     Implements IDisposable
 

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>The jobs that talk to the controller stand-in on the serial line.</summary>
+''' <summary>What the program does over the serial line, against the controller stand-in.</summary>
 Public Class SerialTests
     Implements IDisposable
 
