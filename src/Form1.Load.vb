@@ -172,7 +172,6 @@ Partial Public Class Form1
             COMPortsBox.SelectedIndex = F
             If COMPortsBox.Text = ports Then s_start = 1 : Exit For
         Next
-Pusk:
         ' The port is opened automatically only when the saved port exists and SAVEPORT is
         ' checked.
         If s_start = 1 And CheckBox2.Checked = True Then
