@@ -28,9 +28,9 @@ Partial Public Class Form1
         ' default is written both for a missing key and for an empty value. An existing value is
         ' never overwritten.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", "") = "" Then
-            Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("Format", "tNA14BMoPJMGSg5U8BbYnCU6uBQQQSAS")
-            NewKey3.Close()
+            Dim NewKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
+            NewKey.SetValue("Format", "tNA14BMoPJMGSg5U8BbYnCU6uBQQQSAS")
+            NewKey.Close()
         End If
         Passwords = PasswordDecrypt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "Format", ""))
         For F = 1 To 500
@@ -39,17 +39,17 @@ Partial Public Class Form1
         ' The "60" default covers only a missing value, while the comparison with "" also catches
         ' a missing key or a stored empty string.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60") = "" Then
-            Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("free", "60")
-            NewKey3.Close()
+            Dim NewKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
+            NewKey.SetValue("free", "60")
+            NewKey.Close()
         End If
         Lbl_free.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "free", "60")
         Cmb_free.Text = Lbl_free.Text
         ' The default tariff uses a comma as its decimal separator.
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7") = "" Then
-            Dim NewKey3 As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
-            NewKey3.SetValue("pay", "0,7")
-            NewKey3.Close()
+            Dim NewKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\ParkWash")
+            NewKey.SetValue("pay", "0,7")
+            NewKey.Close()
         End If
         Lbl_tarif.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ParkWash", "pay", "0,7")
 
