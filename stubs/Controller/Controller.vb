@@ -128,11 +128,11 @@ Public Module Controller
             Case &HC2
                 Water(Frame(3) + 1) = Frame(4) = 1
             Case &HC3
-                Array.Copy(Frame, 3, Settings, 0, 7)
+                Array.Copy(Frame, 3, Settings, 0, Settings.Length)
             Case &HC4
                 ClockOffset = New Date(2000 + Frame(3), Frame(4), Frame(5), Frame(6), Frame(7), Date.Now.Second) - Date.Now
             Case &HC6
-                Array.Copy(Frame, 3, BayStates, 0, 8)
+                Array.Copy(Frame, 3, BayStates, 0, BayStates.Length)
                 Colour1 = Frame(11) : Colour2 = Frame(12) : Brightness = Frame(14)
             Case &HC9
                 Table.Clear()
