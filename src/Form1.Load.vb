@@ -134,7 +134,7 @@ Partial Public Class Form1
                 Cmb_num_post2.Items.Add(F)
             End If
         Next
-        ' Items run from 0 to 8, so the saved index equals the bay count. Max_Post must be set
+        ' Items run from 0 to 8, so the saved bay count is also its index. Max_Post must be set
         ' before Starts, because Nast_vid sizes the layout from it.
         Cmb_max_post.SelectedIndex = objIniFile.GetString("FORM", "MaxPost", "8")
         Max_Post = Cmb_max_post.Text

@@ -61,18 +61,18 @@ Partial Public Class Form1
         objIniFile.WriteString("FORM", "Left", Me.Left)
         objIniFile.WriteString("FORM", "Width", Me.Width)
 
-        ' The selected indices are stored rather than the texts, so they only restore correctly if
-        ' the combo lists keep the same items in the same order.
+        ' The poll timer's list starts at 4 and takes no typing: its index is stored. The other boxes
+        ' take typing, which leaves SelectedIndex at -1: their texts are stored.
         objIniFile.WriteString("FORM", "Timer", Cmb_tmr_opros.SelectedIndex)
-        objIniFile.WriteString("FORM", "MaxPost", Cmb_max_post.SelectedIndex)
-        objIniFile.WriteString("FORM", "NumPost", Cmb_num_post2.SelectedIndex)
+        objIniFile.WriteString("FORM", "MaxPost", Cmb_max_post.Text)
+        objIniFile.WriteString("FORM", "NumPost", Cmb_num_post2.Text)
         objIniFile.WriteString("FORM", "Tarif", Lbl_tarif.Text)
 
-        objIniFile.WriteString("FORM", "Zaezd", Cmb_zaezd.SelectedIndex)
-        objIniFile.WriteString("FORM", "Siezd", Cmb_siezd.SelectedIndex)
-        objIniFile.WriteString("FORM", "TimerVorota1", Cmb_timer1.SelectedIndex)
-        objIniFile.WriteString("FORM", "TimerVorota2", Cmb_timer2.SelectedIndex)
-        objIniFile.WriteString("FORM", "Povtor", Cmb_povtkom.SelectedIndex)
+        objIniFile.WriteString("FORM", "Zaezd", Cmb_zaezd.Text)
+        objIniFile.WriteString("FORM", "Siezd", Cmb_siezd.Text)
+        objIniFile.WriteString("FORM", "TimerVorota1", Cmb_timer1.Text)
+        objIniFile.WriteString("FORM", "TimerVorota2", Cmb_timer2.Text)
+        objIniFile.WriteString("FORM", "Povtor", Cmb_povtkom.Text)
         Form2.Close()
     End Sub
 

@@ -191,11 +191,15 @@ Public Class SerialTests
                     F.Top = 120
                     F.Cmb_tmr_opros.SelectedIndex = 3
                     F.Cmb_siezd.SelectedIndex = 9
+                    ' Typed, as Mono's box takes a key: its text box's KeyPress sets SelectedIndex to -1, then the text changes.
+                    Dim Typed As TextBox = GetType(ComboBox).GetField("textbox_ctrl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F.Cmb_max_post)
+                    GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Typed, {New KeyPressEventArgs("6"c)})
+                    Typed.Text = "6"
                 End Sub)
         App.Close()
-        Assert.Equal("150|120|3|9|5", String.Join("|", {"Left", "Top", "Timer", "Siezd", "MaxPost"}.Select(Function(Key) App.Config("FORM", Key))))
+        Assert.Equal("150|120|3|9|6", String.Join("|", {"Left", "Top", "Timer", "Siezd", "MaxPost"}.Select(Function(Key) App.Config("FORM", Key))))
         App.Start()
-        Assert.Equal("150|120|3|9|5", App.Run(Function(F) F.Left & "|" & F.Top & "|" & F.Cmb_tmr_opros.SelectedIndex & "|" & F.Cmb_siezd.Text & "|" & F.Cmb_max_post.Text))
+        Assert.Equal("150|120|3|9|6|6", App.Run(Function(F) F.Left & "|" & F.Top & "|" & F.Cmb_tmr_opros.SelectedIndex & "|" & F.Cmb_siezd.Text & "|" & F.Cmb_max_post.Text & "|" & Max_Post))
     End Sub
 
     <Fact>
