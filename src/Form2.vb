@@ -3,7 +3,7 @@ Imports System.IO
 Public Class Form2
     Private root As String = Application.StartupPath & "\LOG"
     Private FileFilter As String = "*.ini"
-    Dim D As Integer, n_nums As String, n_nums2 As String, n_nums3 As String, n_nums4 As String, n_nums5 As String, Oplata As Integer
+    Dim D As Integer, n_nums As String, n_nums2 As String, n_nums3 As String, n_nums4 As String, n_nums5 As String, Oplata As Decimal
 
     Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         With ListView1

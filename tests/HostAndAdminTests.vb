@@ -189,7 +189,7 @@ Public Class HostAndAdminTests
     Public Sub AnalyticsListsTheDaysAndTheWashesOfABay()
         App.Clean()
         App.Start()
-        ReceiveTable(Record(1, 1, 8, 0, 2, 0), Record(1, 2, 8, 10, 3, 0), Record(1, 2, 9, 50, 12, 30))
+        ReceiveTable(Record(1, 1, 8, 0, 2, 0), Record(1, 2, 8, 10, 3, 0), Record(1, 2, 9, 50, 12, 31))
         ' A record of last month, still in the table, goes to last month's folder; its day has no bay 1.
         ReceiveTable(Record(2, 3, 8, 0, 1, 0, 1))
         Assert.Equal("Всего минут: 0|ОБЩЕЕ КОЛИЧЕСТВО МИНУТ: 1", App.Run(Function(F) Lbl_All_Time(1).Text & "|" & All_Col_Min.Text))
@@ -204,7 +204,7 @@ Public Class HostAndAdminTests
                                          Window.tvTree.SelectedNode = Days(0).Single(Function(Node) Node.Text = "02").Nodes(0)
                                          Return String.Join("|", Window.ListView1.Items.Cast(Of ListViewItem).Select(Function(Item) String.Join(" ", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(Cell) Cell.Text)))) & "|" & Window.Label6.Text
                                      End Function)
-        Assert.Equal("1 08:10 08:13:00 03:00 03:00 60|2 09:50 10:02:30 12:30 12:30 345|Итого: 405", Rows)
+        Assert.Equal("1 08:10 08:13:00 03:00 03:00 60|2 09:50 10:02:31 12:31 12:31 345,5|Итого: 405,5", Rows)
     End Sub
 
 End Class
